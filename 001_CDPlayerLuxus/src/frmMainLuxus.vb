@@ -47,7 +47,7 @@ Public Class frmMainLuxus
         ft.SetMotor(mLeseSchlitten, FishFace40.Dir.stopp)
         'Verarbeitung
         Dim ipos As Integer = 0
-        Dim ipitch, ifreq As Integer
+        Dim ipitch As Integer
         Dim sDSide As String
         lstWerte.Items.Add("Dekodierte Töne")
         Do

@@ -48,7 +48,7 @@ Public Class frmMainLuxus
         'Verarbeitung
         Dim ipos As Integer = 0
         Dim ipitch As Integer
-        Dim sDSide As String
+        Dim sGroupBits As String
         lstWerte.Items.Add("Dekodierte Töne")
         Do
             ' Four bits give a value of 0 to 15, times 100 Hz; for example bits 1,0,1,1 give
@@ -57,9 +57,9 @@ Public Class frmMainLuxus
                            + Datenfeld(ipos + 2) * 2 + Datenfeld(ipos + 3)) * 100
             If ft.Finish Then Exit Do
             lblStatus.Text = "Tonfrequenz : " + ipitch.ToString
-            sDSide = Datenfeld(ipos).ToString + Datenfeld(ipos + 1).ToString _
+            sGroupBits = Datenfeld(ipos).ToString + Datenfeld(ipos + 1).ToString _
                        + Datenfeld(ipos + 2).ToString + Datenfeld(ipos + 3).ToString
-            lstWerte.Items.Add(sDSide + "->Frequenz : " + ipitch.ToString)
+            lstWerte.Items.Add(sGroupBits + "->Frequenz : " + ipitch.ToString)
             ' Lets the list repaint and a HALT click arrive during playback.
             Application.DoEvents()
             ' A zero group only pauses, because Console.Beep rejects frequencies below 37 Hz.

@@ -101,7 +101,7 @@ Public Class CDPlayerOrig
         Dim Ton As Integer
 
         ' Each group of four bits becomes one tone, first bit highest: True,False,True,True gives
-        ' 8+2+1=11 and a 1100 Hz beep. Groups start at 0..70, so bits 0..73 are read.
+        ' 8+2+1=11 and a 1100 Hz beep. Groups start at 0, 4, ... 68, so bits 0..71 are read.
         For I As Integer = 0 To 70 Step 4
             Ton = 0
             If Datenfeld(I) Then Ton += 8

@@ -56,11 +56,7 @@ Public Class FishFace
     ' Set to True by the calling form to halt a running action.
     Public Property NotHalt As Boolean
 
-    Public Sub OpenInterface(ByVal interfaceType As IFTypen, ByVal port As Integer)
-        OpenInterface(interfaceType, port, 0)
-    End Sub
-
-    Public Sub OpenInterface(ByVal interfaceType As IFTypen, ByVal port As Integer, ByVal interval As Integer)
+    Public Sub OpenInterface(ByVal interfaceType As IFTypen, ByVal port As Integer, Optional ByVal interval As Integer = 0)
         Try
             discBits = String.Concat(IO.File.ReadAllText(Environment.GetEnvironmentVariable("FISHFACE_DISC")).Split(Nothing))
         Catch ex As Exception
